@@ -8,12 +8,13 @@ Module basMenuRun
 	Public GsWelderixViewDate As String
 	
 	''' <summary>
-	''' Loads the special ID and the change-date setting from the registry. The functions below read
-	''' these globals, so this must run first.
+	''' Loads the special ID, the change-date setting and the view date (yyyymmdd) from the registry.
+	''' The functions below read these globals, so this must run first, on an open connection.
 	''' </summary>
 	Sub GtMenuFrmActive()
 		GsWelderixSpecialID = GsStringDecoding(Trim(GtGetRegistry("WelderixSpecialID", 0)))
 		GiWelderixChgDate = GiGetRegistry("WelderixChgDate", 0)
+		GsWelderixViewDate = GsGetRegistry("WelderixViewDate", 0)
 	End Sub
 	
 	''' <summary>

@@ -32,7 +32,6 @@ Public Class frmMain
         Timer1.Enabled = False
         Timer2.Enabled = False
 
-        GtMenuFrmActive()                                                                                       'B/C    메뉴
         GtGetDbSelect()                                                                                         'B/C    MSSQL 데이타베이스 처리
 
         'B/C    ID, PASSWORD 검색 (BASS0900)
@@ -51,6 +50,8 @@ Public Class frmMain
             GtDbDisConnect(GAdoCon)
         Loop
 
+        GtMenuFrmActive()                                                                                       'B/C    메뉴
+
         ' The clock starts only after login. Until its first tick the labels show the placeholders
         ' below.
         Timer1.Enabled = True
@@ -64,19 +65,19 @@ Public Class frmMain
         GiPwrkAutority = GiMenuAuthority("mnu09902")
 
         ' The date picker stays enabled only for authority 1 or -1 on mnu09902, and
-        ' GiMdoChangeDate() = 1 locks it regardless.
+        ' GiWelderixChangeDate() = 1 locks it regardless.
         If GiPwrkAutority <> 1 And GiPwrkAutority <> -1 Then            'B/C    담당자가 아닌경우
             dtPicker1.Enabled = False
         End If
 
-        If GiMdoChangeDate() = 1 Then
+        If GiWelderixChangeDate() = 1 Then
             dtPicker1.Enabled = Not True
         End If
 
-        ' If GiMdoViewDate blocks today's date, the message shows the limit and End stops the
+        ' If GiWelderixViewDate blocks today's date, the message shows the limit and End stops the
         ' whole application, not just this form.
-        If GiMdoViewDate(fiYear, fiMon, fiDay) = 1 Then
-            MsgBox("* 조회작업 불가입니다 (" & GsMdoViewDate & "까지) ..... !", , "결재작업")
+        If GiWelderixViewDate(fiYear, fiMon, fiDay) = 1 Then
+            MsgBox("* 조회작업 불가입니다 (" & GsWelderixViewDate & "까지) ..... !", , "결재작업")
             End
         End If
 

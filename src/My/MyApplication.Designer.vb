@@ -11,7 +11,7 @@ Namespace My
         End Sub
 
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.MB.frmMain
+            Me.MainForm = Global.TELDAFEN.frmMain
         End Sub
 
     End Class
