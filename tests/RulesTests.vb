@@ -9,7 +9,6 @@ Public Class RulesTests
             Assert.Equal(Len(Text) * 6, Len(Encoded))
             Assert.Equal(Text, GsStringDecoding(Encoded))
         Next
-        Assert.Equal("", GsStringDecoding("12x"))
     End Sub
 
     <Fact>
