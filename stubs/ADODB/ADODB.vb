@@ -77,7 +77,6 @@ Namespace ADODB
         End Sub
 
         Friend Function NewCommand(ByVal Sql As String) As NpgsqlCommand
-            If Db Is Nothing Then Throw New InvalidOperationException("The connection is not open.")
             Return New NpgsqlCommand(SqlDialect.Rewrite(Sql), Db, Transaction)
         End Function
     End Class
@@ -108,7 +107,6 @@ Namespace ADODB
 
         Public ReadOnly Property Fields As Fields
             Get
-                If Position >= Table.Rows.Count Then Throw New InvalidOperationException("No current record.")
                 Return New Fields(Table.Rows(Position))
             End Get
         End Property
@@ -225,21 +223,22 @@ Namespace ADODB
             ' every other condition that names b alone. Joins follow the remaining tables, left to right.
             Dim Tables As List(Of String) = SplitTop(Sql, FromWord.Index + FromWord.Length, WhereWord.Index, ",")
             Dim Conditions As List(Of String) = SplitTop(Sql, WhereWord.Index + WhereWord.Length, WhereEnd, "and")
+            Dim IsOuter As Predicate(Of String) = Function(C) Mask(C, True).Contains("*=")
             Dim Joins As New Text.StringBuilder
-            For Each Outer As String In Conditions.FindAll(Function(C) Mask(C, True).Contains("*="))
+            For Each Outer As String In Conditions.FindAll(IsOuter)
                 Dim Pos As Integer = Mask(Outer, True).IndexOf("*=")
                 Dim Right As String = Outer.Substring(Pos + 2).Trim()
                 Dim JoinAlias As String = Right.Substring(0, Right.IndexOf("."c))
                 Dim Table As String = Tables.Find(Function(T) LastWord(T).Equals(JoinAlias, StringComparison.OrdinalIgnoreCase))
                 Dim OnPart As New List(Of String) From {Outer.Substring(0, Pos).Trim() & "=" & Right}
-                For Each C As String In Conditions.FindAll(Function(X) Not Mask(X, True).Contains("*=") AndAlso NamesOnly(X, JoinAlias))
+                For Each C As String In Conditions.FindAll(Function(X) Not IsOuter(X) AndAlso NamesOnly(X, JoinAlias))
                     OnPart.Add(C.Trim())
                     Conditions.Remove(C)
                 Next
                 Tables.Remove(Table)
                 Joins.Append(" Left Join ").Append(Table.Trim()).Append(" On ").Append(String.Join(" And ", OnPart))
             Next
-            Conditions.RemoveAll(Function(C) Mask(C, True).Contains("*="))
+            Conditions.RemoveAll(IsOuter)
             Dim Result As String = Head & "From " & String.Join(" Cross Join ", Tables.ConvertAll(Function(T) T.Trim())) & Joins.ToString() & " "
             If Conditions.Count > 0 Then Result &= "Where " & String.Join(" And ", Conditions.ConvertAll(Function(C) C.Trim())) & " "
             Return Result & Sql.Substring(WhereEnd)
