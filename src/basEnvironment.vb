@@ -16,7 +16,7 @@ Module basEnvironment
 	Function GiGetEnvironment(ByVal EnvID As String, ByVal EnvKey As String) As Long
 		Dim EnvRs As New ADODB.Recordset
 		Dim EnvSQL As String
-		Dim Result As Integer
+		Dim Result As Long
 		
 		On Error Resume Next
 		EnvSQL = "Select * from WelderixEnvironment Where EnvID='" & SqlText(EnvID) & "' And EnvKey='" & SqlText(EnvKey) & "'"
@@ -93,7 +93,7 @@ Module basEnvironment
 		Dim EnvSQL As String
 		Dim EnvID00 As String
 		Dim EnvKey00 As String
-		Dim EnvInt00 As Integer
+		Dim EnvInt00 As Long
 		Dim EnvChar00 As String
 		Dim EnvText00 As String
 		Dim EnvSss100 As Integer
@@ -169,7 +169,7 @@ Module basEnvironment
 		Dim EnvSQL As String
 		Dim EnvID00 As String
 		Dim EnvKey00 As String
-		Dim EnvInt00 As Integer
+		Dim EnvInt00 As Long
 		Dim EnvChar00 As String
 		Dim EnvText00 As String
 		Dim EnvSss100 As Integer
@@ -240,7 +240,7 @@ Module basEnvironment
 		Dim EnvSQL As String
 		Dim EnvID00 As String
 		Dim EnvKey00 As String
-		Dim EnvInt00 As Integer
+		Dim EnvInt00 As Long
 		Dim EnvChar00 As String
 		Dim EnvText00 As String
 		Dim EnvSss100 As Integer

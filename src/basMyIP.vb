@@ -103,6 +103,8 @@ Module basMyIP
 		End If
 		
 ExitGetHostAddress: 
+		objReader.Close()
+		objRes.Close()
 		GsGetMyComputerIP = Result
 	End Function
 End Module

@@ -213,7 +213,7 @@ Module basRegistry
 		Dim ORc1 As New ADODB.Recordset
 		Dim stQuery1 As String
 		Dim stKey As String
-		Dim iiVal As Integer
+		Dim iiVal As Long
 		Dim isVal As String
 		Dim itVal As String
 		Dim iiSss1 As Integer
@@ -248,7 +248,7 @@ Module basRegistry
 		If Err.Number = 0 Then
 			If ORc1.RecordCount <> 0 Then
 				stKey = Trim(RegKey)
-				iiVal = CInt(GcGetValue((ORc1.Fields.Item("RegInt").Value).ToString()))
+				iiVal = CLng(GcGetValue((ORc1.Fields.Item("RegInt").Value).ToString()))
 				' The same call is used on the insert path, so both paths store the same form of
 				' RegString.
 				isVal = GsGetStringTrim(RegString, 50)
@@ -299,7 +299,7 @@ Module basRegistry
 		Dim ORc1 As New ADODB.Recordset
 		Dim stQuery1 As String
 		Dim stKey As String
-		Dim iiVal As Integer
+		Dim iiVal As Long
 		Dim isVal As String
 		Dim itVal As String
 		Dim iiSss1 As Integer
@@ -334,7 +334,7 @@ Module basRegistry
 		If Err.Number = 0 Then
 			If ORc1.RecordCount <> 0 Then
 				stKey = Trim(RegKey)
-				iiVal = CInt(GcGetValue((ORc1.Fields.Item("RegInt").Value).ToString()))
+				iiVal = CLng(GcGetValue((ORc1.Fields.Item("RegInt").Value).ToString()))
 				isVal = GsGetStringTrim((ORc1.Fields.Item("RegChar").Value).ToString(), 0)
 				itVal = Trim(RegString)
 				iiSss1 = CInt(GcGetValue((ORc1.Fields.Item("RegSss1").Value).ToString()))

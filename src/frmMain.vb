@@ -110,7 +110,7 @@ Public Class frmMain
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ToolStripStatusLabel2.Text = Space(1) & Format(Date.Now, "yyyy-MM-dd") & Space(1)
-        ToolStripStatusLabel1.Text = Space(1) & Format(Date.Now, "hh:mm:ss") & Space(1)
+        ToolStripStatusLabel1.Text = Space(1) & Format(Date.Now, "HH:mm:ss") & Space(1)
     End Sub
 
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
@@ -496,13 +496,13 @@ Public Class frmMain
 
         fpSpread2.Col = 1
         Sx = GsGetStringTrim(fpSpread2.Value, 0)
-        ' The total row has no hour in column 1. It is treated as "00", which the receipt query
-        ' takes as no time limit.
+        ' The total row has no hour in column 1. It is shown as "00", and its fiBmnTime -1 tells
+        ' the receipt query to take no time limit.
         If Sx = "" Then
             Sx = "00"
         End If
 
-        fiBmnTime = Val(Sx)
+        fiBmnTime = IIf(GsGetStringTrim(fpSpread2.Value, 0) = "", -1, Val(Sx))
         BmnTimeLbl.Text = Sx
 
         Me.UseWaitCursor = Not False
@@ -896,9 +896,8 @@ Public Class frmMain
                 "    And   A.PctPsnKey*=E.PcdKey " & _
                 "    And   C.GcdBmn" & fiBmn & "Key=D.EcdKey And D.EcdIO=10" & fiBmn & " " & _
                 "    And   Cast(D.EcdNo / 10000000 As BigInt)=" & fiBmnNo & " "
-            ' A zero hour skips the time filter, so both the total row of fpSpread2, read as "00",
-            ' and the 00 hour row list the whole day.
-            If fiBmnTime <> 0 Then
+            ' The total row of fpSpread2 (fiBmnTime -1) skips the time filter and lists the whole day.
+            If fiBmnTime >= 0 Then
                 LsSql = LsSql & " And A.PctWrtTime>=" & LsTime & " And A.PctWrtTime<" & LsTmpTo & " "
             End If
             LsSql = LsSql & " Order by A.PctWrtTime "
@@ -921,7 +920,7 @@ Public Class frmMain
                 "    And   A.PctPsnKey*=E.PcdKey " & _
                 "    And   C.GcdBmn" & fiBmn & "Key=D.EcdKey And D.EcdIO=10" & fiBmn & " " & _
                 "    And   Cast(D.EcdNo / 10000000 As BigInt)=" & fiBmnNo & " "
-            If fiBmnTime <> 0 Then
+            If fiBmnTime >= 0 Then
                 LsSql = LsSql & " And A.PctWrtTime>=" & LsTime & " And A.PctWrtTime<" & LsTmpTo & " "
             End If
             LsSql = LsSql & " Group by C.GcdNo, C.GcdBarcode, C.GcdName, C.GcdKyg " & _

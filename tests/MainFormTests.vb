@@ -112,6 +112,12 @@ Public Class MainFormTests
             Activate(Main.fpSpread2, 1)
             Main.BmnView2Cmd.PerformClick()
             Assert.Equal({"0|0|B001|라면|120g|3|1,000|3,000||0|0 : ", "0|0|B002|우유|1L|1|2,500|2,500||0|0 : "}, Rows(Main.fpSpread3))
+            Main.dtPicker1.Value = ManyDay
+            Main.GdsSel1Opt.PerformClick()
+            Main.ChtListCmd.PerformClick()
+            DoubleClick(Main.fpSpread1, 1)
+            DoubleClick(Main.fpSpread2, 1)
+            Assert.Equal({"200|1|M0|G0||1|10|10|000000|1|101 : 김판매"}, Rows(Main.fpSpread3))
         End Using
     End Sub
 

@@ -32,14 +32,14 @@ Friend Module Sales
         AddReceipt(OtherDay, 1, "111111", 1, 1, 1, 1000)
         AddReceipt(OtherDay.AddDays(1), 1, "111111", 1, 3, 1, 3000)
         ' ManyDay: 40 departments 300..339 with a sale each at noon, and department 300 a sale in
-        ' each of the hours 01 to 20 as well.
+        ' each of the hours 00 to 19 as well.
         Exec("Insert Into ExtCode Select 300 + i, 101, (300 + i) * 10000000::bigint, 'D' || i, false From generate_series(0, 39) i")
         Exec("Insert Into BmnView Select 'tester', 1, (300 + i) * 10000000::bigint, 1 From generate_series(0, 39) i")
         Exec("Insert Into GdsCode Select 300 + i, 300 + i, 'M' || i, 'G' || i, '', 300 + i, 0, 0 From generate_series(0, 39) i")
         Exec("Insert Into PanChit2503 Select 2025, 3, 9, 100 + i, '120000', 1, 1 From generate_series(0, 39) i
-              Union All Select 2025, 3, 9, 200 + h, lpad(h::text, 2, '0') || '0000', 1, 1 From generate_series(1, 20) h")
+              Union All Select 2025, 3, 9, 200 + h, lpad(h::text, 2, '0') || '0000', 1, 1 From generate_series(0, 19) h")
         Exec("Insert Into PanGods2503 Select 2025, 3, 9, 100 + i, 1, 300 + i, 1, 10, 10 From generate_series(0, 39) i
-              Union All Select 2025, 3, 9, 200 + h, 1, 300, 1, 10, 10 From generate_series(1, 20) h")
+              Union All Select 2025, 3, 9, 200 + h, 1, 300, 1, 10, 10 From generate_series(0, 19) h")
     End Sub
 
     ''' <summary>Every row of a grid, each as its cells' text joined by "|".</summary>

@@ -1,5 +1,6 @@
 -- Stand-in for the shop's SQL Server database: the tables and columns that TELDAFEN's SQL names,
--- in PostgreSQL 15. SQL Server's bit column EcdJata is boolean here.
+-- in PostgreSQL 15. SQL Server's bit column EcdJata is boolean here; RegInt and EnvInt are bigint, read
+-- and written as Long.
 
 -- SQL Server compares a character column with a number by converting the text (frmMain compares
 -- A.PctWrtTime, hhmmss, with 090000-style numbers); this cast gives PostgreSQL the same.
@@ -12,10 +13,10 @@ Create Table LogOns (LgsPsnKey integer, LgsPwd varchar(120));
 Create Table Manage (MngPsnKey integer, MngMnuID varchar(20), MngMnuAll integer Default 0, MngMnuView integer Default 0,
     MngPrint integer Default 0, MngKyolje integer Default 0);
 
-Create Table MdoRegistry (RegKey varchar(50), RegInt integer, RegChar varchar(50), RegText text,
+Create Table MdoRegistry (RegKey varchar(50), RegInt bigint, RegChar varchar(50), RegText text,
     RegSss1 integer, RegSss2 integer, RegSss3 integer, RegSss4 integer, RegSss5 integer);
 Create Table MdoKorea (Like MdoRegistry);
-Create Table WelderixEnvironment (EnvID varchar(20), EnvKey varchar(50), EnvInt integer, EnvChar varchar(50), EnvText text,
+Create Table WelderixEnvironment (EnvID varchar(20), EnvKey varchar(50), EnvInt bigint, EnvChar varchar(50), EnvText text,
     EnvSss1 integer, EnvSss2 integer, EnvSss3 integer, EnvSss4 integer, EnvSss5 integer);
 
 Create Table ExtCode (EcdKey integer, EcdIO integer, EcdNo bigint, EcdName varchar(30), EcdJata boolean Default false);
