@@ -496,13 +496,13 @@ Public Class frmMain
 
         fpSpread2.Col = 1
         Sx = GsGetStringTrim(fpSpread2.Value, 0)
-        ' The total row has no hour in column 1. It is shown as "00", and its fiBmnTime -1 tells
-        ' the receipt query to take no time limit.
+        ' The total row has no hour in column 1. Its fiBmnTime -1 tells the receipt query to take
+        ' no time limit, and it is shown as "00".
+        fiBmnTime = IIf(Sx = "", -1, Val(Sx))
         If Sx = "" Then
             Sx = "00"
         End If
 
-        fiBmnTime = IIf(GsGetStringTrim(fpSpread2.Value, 0) = "", -1, Val(Sx))
         BmnTimeLbl.Text = Sx
 
         Me.UseWaitCursor = Not False
