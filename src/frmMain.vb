@@ -527,8 +527,8 @@ Public Class frmMain
         Dim AdoRs As New ADODB.Recordset
         Dim LsSql As String
         Dim LlX As Long
-        Dim LiAmd As Decimal
-        Dim LiVat As Decimal
+        Dim LiSu As Decimal
+        Dim LiGum As Decimal
 
         Dim LiRecordCount As Long
         Dim LiToSu As Decimal
@@ -610,13 +610,12 @@ Public Class frmMain
             For LlX = 1 To LiRecordCount
                 fpSpread1.Row = LlX
 
-                ' LiAmd holds the PcgSu sum and LiVat the PcgGum sum, whatever their names
-                ' suggest. Column 4 below is PcgGum divided by PcgSu to 2 places.
-                LiAmd = GcGetValue(AdoRs.Fields("PcgSu").Value.ToString())
-                LiVat = GcGetValue(AdoRs.Fields("PcgGum").Value.ToString())
+                ' Column 4 below is PcgGum divided by PcgSu to 2 places.
+                LiSu = GcGetValue(AdoRs.Fields("PcgSu").Value.ToString())
+                LiGum = GcGetValue(AdoRs.Fields("PcgGum").Value.ToString())
 
-                LiToSu = LiToSu + LiAmd
-                LiToGum = LiToGum + LiVat
+                LiToSu = LiToSu + LiSu
+                LiToGum = LiToGum + LiGum
 
                 fpSpread1.Col = 1
                 ' Column 1 is read back by fsDisplayDat1Rtn into fiBmnNo, which the next queries
@@ -628,13 +627,13 @@ Public Class frmMain
                 fpSpread1.Value = GsGetStringTrim(AdoRs("EcdName").Value.ToString, 0)
 
                 fpSpread1.Col = 3
-                fpSpread1.Value = GsCurToString140(LiAmd, 0)
+                fpSpread1.Value = GsCurToString140(LiSu, 0)
 
                 fpSpread1.Col = 4
-                fpSpread1.Value = GsCurToString140(GcDiv(LiVat, LiAmd, 2), 0)
+                fpSpread1.Value = GsCurToString140(GcDiv(LiGum, LiSu, 2), 0)
 
                 fpSpread1.Col = 5
-                fpSpread1.Value = GsCurToString140(LiVat, 0)
+                fpSpread1.Value = GsCurToString140(LiGum, 0)
 
                 fpSpread1.Col = 6
                 fpSpread1.Value = ""
@@ -679,10 +678,10 @@ Public Class frmMain
                 fpSpread1.Row = LlX
 
                 fpSpread1.Col = 5
-                LiVat = GcStrToCurrency(fpSpread1.Value)
+                LiGum = GcStrToCurrency(fpSpread1.Value)
 
                 fpSpread1.Col = 6
-                fpSpread1.Value = GsCurToString122(GcPiik1(LiVat, LiToGum), 0)
+                fpSpread1.Value = GsCurToString122(GcPiik1(LiGum, LiToGum), 0)
             Next
 
         End If
@@ -699,8 +698,8 @@ Public Class frmMain
         Dim LsSql As String
         Dim LlX As Long
         Dim LiTime As Integer
-        Dim LiAmd As Decimal
-        Dim LiVat As Decimal
+        Dim LiSu As Decimal
+        Dim LiGum As Decimal
         Dim LsTime As String
         Dim LlRecordCount As Long
         Dim LsText As String
@@ -761,11 +760,11 @@ Public Class frmMain
                     LiTime = 0
                 End If
 
-                LiAmd = GcGetValue(AdoRs("PcgSu").Value.ToString)
-                LiVat = GcGetValue(AdoRs("PcgGum").Value.ToString)
+                LiSu = GcGetValue(AdoRs("PcgSu").Value.ToString)
+                LiGum = GcGetValue(AdoRs("PcgGum").Value.ToString)
 
-                LiToSu = LiToSu + LiAmd
-                LiToGum = LiToGum + LiVat
+                LiToSu = LiToSu + LiSu
+                LiToGum = LiToGum + LiGum
 
                 LsText = ""
                 If LiTime = 0 Then LsText = "오전12시~오전01시"
@@ -801,13 +800,13 @@ Public Class frmMain
                 fpSpread2.Value = LsText
 
                 fpSpread2.Col = 3
-                fpSpread2.Value = GsCurToString140(LiAmd, 0)
+                fpSpread2.Value = GsCurToString140(LiSu, 0)
 
                 fpSpread2.Col = 4
-                fpSpread2.Value = GsCurToString140(GcDiv(LiVat, LiAmd, 2), 0)
+                fpSpread2.Value = GsCurToString140(GcDiv(LiGum, LiSu, 2), 0)
 
                 fpSpread2.Col = 5
-                fpSpread2.Value = GsCurToString140(LiVat, 0)
+                fpSpread2.Value = GsCurToString140(LiGum, 0)
 
                 fpSpread2.Col = 6
                 fpSpread2.Value = ""
@@ -842,10 +841,10 @@ Public Class frmMain
                 fpSpread2.Row = LlX
 
                 fpSpread2.Col = 5
-                LiVat = GcStrToCurrency(fpSpread2.Value)
+                LiGum = GcStrToCurrency(fpSpread2.Value)
 
                 fpSpread2.Col = 6
-                fpSpread2.Value = GsCurToString122(GcPiik1(LiVat, LiToGum), 0)
+                fpSpread2.Value = GsCurToString122(GcPiik1(LiGum, LiToGum), 0)
             Next
         End If
 
