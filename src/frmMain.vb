@@ -71,7 +71,7 @@ Public Class frmMain
         End If
 
         If GiWelderixChangeDate() = 1 Then
-            dtPicker1.Enabled = Not True
+            dtPicker1.Enabled = False
         End If
 
         ' If GiWelderixViewDate blocks today's date, the message shows the limit and End stops the
@@ -423,17 +423,17 @@ Public Class frmMain
     ''' </summary>
     Private Sub fsDisplayDataRtn(ByVal Sx As Integer)
         '        Display data_Rtn
-        Me.UseWaitCursor = Not False
-        ChtViewCmd.Enabled = Not True
-        ChtListCmd.Enabled = Not True
+        Me.UseWaitCursor = True
+        ChtViewCmd.Enabled = False
+        ChtListCmd.Enabled = False
 
         My.Application.DoEvents()
 
         fsDisplayDataSub(Sx)
 
-        ChtViewCmd.Enabled = Not False
-        ChtListCmd.Enabled = Not False
-        Me.UseWaitCursor = Not True
+        ChtViewCmd.Enabled = True
+        ChtListCmd.Enabled = True
+        Me.UseWaitCursor = False
 
         On Error Resume Next
 
@@ -467,15 +467,15 @@ Public Class frmMain
 
         BmnNameLbl.Text = fsBmnName
 
-        Me.UseWaitCursor = Not False
-        BmnView1Cmd.Enabled = Not True
+        Me.UseWaitCursor = True
+        BmnView1Cmd.Enabled = False
 
         My.Application.DoEvents()
 
         fsDisplayDat1Sub()
 
-        BmnView1Cmd.Enabled = Not False
-        Me.UseWaitCursor = Not True
+        BmnView1Cmd.Enabled = True
+        Me.UseWaitCursor = False
 
         On Error Resume Next
 
@@ -505,15 +505,15 @@ Public Class frmMain
 
         BmnTimeLbl.Text = Sx
 
-        Me.UseWaitCursor = Not False
-        BmnView2Cmd.Enabled = Not True
+        Me.UseWaitCursor = True
+        BmnView2Cmd.Enabled = False
 
         My.Application.DoEvents()
 
         fsDisplayDat2Sub()
 
-        BmnView2Cmd.Enabled = Not False
-        Me.UseWaitCursor = Not True
+        BmnView2Cmd.Enabled = True
+        Me.UseWaitCursor = False
 
         On Error Resume Next
 
