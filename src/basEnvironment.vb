@@ -22,9 +22,8 @@ Module basEnvironment
 		EnvSQL = "Select * from WelderixEnvironment Where EnvID='" & SqlText(EnvID) & "' And EnvKey='" & SqlText(EnvKey) & "'"
 		' Cleared right before Open so the check below sees only this call's error.
 		Err.Number = 0
-		' Cursor 3 and lock 3 are a static cursor with optimistic locking. The static cursor gives
-		' a real RecordCount, so zero means no matching row.
-		EnvRs.Open(EnvSQL, GAdoCon, 3, 3)
+		' The static cursor gives a real RecordCount, so zero means no matching row.
+		EnvRs.Open(EnvSQL, GAdoCon, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 		If Err.Number = 0 Then
 			If EnvRs.RecordCount Then
 				Result = GcGetValue(EnvRs.Fields("EnvInt"))
@@ -50,7 +49,7 @@ Module basEnvironment
 		Result = ""
 		EnvSQL = "Select * from WelderixEnvironment Where EnvID='" & SqlText(EnvID) & "' And EnvKey='" & SqlText(EnvKey) & "'"
 		Err.Number = 0
-		EnvRs.Open(EnvSQL, GAdoCon, 3, 3)
+		EnvRs.Open(EnvSQL, GAdoCon, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 		If Err.Number = 0 Then
 			If EnvRs.RecordCount Then
 				Result = GsGetStringTrim(EnvRs.Fields("EnvChar"), 0)
@@ -73,7 +72,7 @@ Module basEnvironment
 		Result = ""
 		EnvSQL = "Select * from WelderixEnvironment Where EnvID='" & SqlText(EnvID) & "' And EnvKey='" & SqlText(EnvKey) & "'"
 		Err.Number = 0
-		EnvRs.Open(EnvSQL, GAdoCon, 3, 3)
+		EnvRs.Open(EnvSQL, GAdoCon, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 		If Err.Number = 0 Then
 			If EnvRs.RecordCount Then
 				Result = GsGetStringTrim((EnvRs.Fields("EnvText").Value).ToString, 0)
@@ -120,7 +119,7 @@ Module basEnvironment
 		GAdoCon.BeginTrans()
 		EnvSQL = "Select * from WelderixEnvironment Where EnvID='" & SqlText(EnvID) & "' And EnvKey='" & SqlText(EnvKey) & "'"
 		Err.Number = 0
-		EnvRs.Open(EnvSQL, GAdoCon, 3, 3)
+		EnvRs.Open(EnvSQL, GAdoCon, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 		If Err.Number = 0 Then
 			If EnvRs.RecordCount Then
 				EnvID00 = Trim(EnvID)
@@ -194,7 +193,7 @@ Module basEnvironment
 		GAdoCon.BeginTrans()
 		EnvSQL = "Select * from WelderixEnvironment Where EnvID='" & SqlText(EnvID) & "' And EnvKey='" & SqlText(EnvKey) & "'"
 		Err.Number = 0
-		EnvRs.Open(EnvSQL, GAdoCon, 3, 3)
+		EnvRs.Open(EnvSQL, GAdoCon, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 		If Err.Number = 0 Then
 			If EnvRs.RecordCount Then
 				EnvID00 = Trim(EnvID)
@@ -263,7 +262,7 @@ Module basEnvironment
 		GAdoCon.BeginTrans()
 		EnvSQL = "Select * from WelderixEnvironment Where EnvID='" & SqlText(EnvID) & "' And EnvKey='" & SqlText(EnvKey) & "'"
 		Err.Number = 0
-		EnvRs.Open(EnvSQL, GAdoCon, 3, 3)
+		EnvRs.Open(EnvSQL, GAdoCon, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 		If Err.Number = 0 Then
 			If EnvRs.RecordCount Then
 				EnvID00 = Trim(EnvID)

@@ -150,7 +150,7 @@ Public Class frmMain
     End Sub
 
     Private Sub fpSpread1_KeyDownEvent(ByVal sender As System.Object, ByVal e As AxFPSpreadADO._DSpreadEvents_KeyDownEvent) Handles fpSpread1.KeyDownEvent
-        If e.keyCode = 13 Then                                              '       13, Enter 키
+        If e.keyCode = Keys.Enter Then                                      '       Enter 키
             fsDisplayDat1Rtn()
         End If
     End Sub
@@ -160,7 +160,7 @@ Public Class frmMain
     End Sub
 
     Private Sub fpSpread2_KeyDownEvent(ByVal sender As System.Object, ByVal e As AxFPSpreadADO._DSpreadEvents_KeyDownEvent) Handles fpSpread2.KeyDownEvent
-        If e.keyCode = 13 Then                                              '       13, Enter 키
+        If e.keyCode = Keys.Enter Then                                      '       Enter 키
             fsDisplayDat2Rtn()
         End If
     End Sub

@@ -10,10 +10,12 @@ Namespace ADODB
 
     Public Enum CursorTypeEnum
         adOpenKeyset = 1
+        adOpenStatic = 3
     End Enum
 
     Public Enum LockTypeEnum
         adLockReadOnly = 1
+        adLockOptimistic = 3
     End Enum
 
     Public Enum CursorLocationEnum
