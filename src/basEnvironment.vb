@@ -75,7 +75,7 @@ Module basEnvironment
 		EnvRs.Open(EnvSQL, GAdoCon, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 		If Err.Number = 0 Then
 			If EnvRs.RecordCount Then
-				Result = GsGetStringTrim((EnvRs.Fields("EnvText").Value).ToString, 0)
+				Result = GsGetStringTrim(EnvRs.Fields("EnvText").Value.ToString, 0)
 			End If
 		End If
 		EnvRs.Close()
@@ -125,13 +125,13 @@ Module basEnvironment
 				EnvID00 = Trim(EnvID)
 				EnvKey00 = Trim(EnvKey)
 				EnvInt00 = EnvValue
-				EnvChar00 = GsGetStringTrim((EnvRs.Fields("EnvChar").Value).ToString, 0)
-				EnvText00 = GsGetStringTrim((EnvRs.Fields("EnvText").Value).ToString, 0)
-				EnvSss100 = GcGetValue((EnvRs.Fields("EnvSss1").Value).ToString)
-				EnvSss200 = GcGetValue((EnvRs.Fields("EnvSss2").Value).ToString)
-				EnvSss300 = GcGetValue((EnvRs.Fields("EnvSss3").Value).ToString)
-				EnvSss400 = GcGetValue((EnvRs.Fields("EnvSss4").Value).ToString)
-				EnvSss500 = GcGetValue((EnvRs.Fields("EnvSss5").Value).ToString)
+				EnvChar00 = GsGetStringTrim(EnvRs.Fields("EnvChar").Value.ToString, 0)
+				EnvText00 = GsGetStringTrim(EnvRs.Fields("EnvText").Value.ToString, 0)
+				EnvSss100 = GcGetValue(EnvRs.Fields("EnvSss1").Value.ToString)
+				EnvSss200 = GcGetValue(EnvRs.Fields("EnvSss2").Value.ToString)
+				EnvSss300 = GcGetValue(EnvRs.Fields("EnvSss3").Value.ToString)
+				EnvSss400 = GcGetValue(EnvRs.Fields("EnvSss4").Value.ToString)
+				EnvSss500 = GcGetValue(EnvRs.Fields("EnvSss5").Value.ToString)
 				EnvSQL = "Update WelderixEnvironment Set EnvInt=" & EnvInt00 & ", EnvChar='" & SqlText(EnvChar00) & "', EnvText='" & SqlText(EnvText00) & "', EnvSss1=" & EnvSss100 & ", EnvSss2=" & EnvSss200 & ", EnvSss3=" & EnvSss300 & ", EnvSss4=" & EnvSss400 & ", EnvSss5=" & EnvSss500 & " Where EnvID='" & SqlText(EnvID00) & "' And EnvKey='" & SqlText(EnvKey00) & "'"
 			Else
 				'   new add
@@ -198,14 +198,14 @@ Module basEnvironment
 			If EnvRs.RecordCount Then
 				EnvID00 = Trim(EnvID)
 				EnvKey00 = Trim(EnvKey)
-				EnvInt00 = GcGetValue((EnvRs.Fields("EnvInt").Value).ToString)
+				EnvInt00 = GcGetValue(EnvRs.Fields("EnvInt").Value.ToString)
 				EnvChar00 = GsGetStringTrim(EnvString, 50)
-				EnvText00 = GsGetStringTrim((EnvRs.Fields("EnvText").Value).ToString, 0)
-				EnvSss100 = GcGetValue((EnvRs.Fields("EnvSss1").Value).ToString)
-				EnvSss200 = GcGetValue((EnvRs.Fields("EnvSss2").Value).ToString)
-				EnvSss300 = GcGetValue((EnvRs.Fields("EnvSss3").Value).ToString)
-				EnvSss400 = GcGetValue((EnvRs.Fields("EnvSss4").Value).ToString)
-				EnvSss500 = GcGetValue((EnvRs.Fields("EnvSss5").Value).ToString)
+				EnvText00 = GsGetStringTrim(EnvRs.Fields("EnvText").Value.ToString, 0)
+				EnvSss100 = GcGetValue(EnvRs.Fields("EnvSss1").Value.ToString)
+				EnvSss200 = GcGetValue(EnvRs.Fields("EnvSss2").Value.ToString)
+				EnvSss300 = GcGetValue(EnvRs.Fields("EnvSss3").Value.ToString)
+				EnvSss400 = GcGetValue(EnvRs.Fields("EnvSss4").Value.ToString)
+				EnvSss500 = GcGetValue(EnvRs.Fields("EnvSss5").Value.ToString)
 				EnvSQL = "Update WelderixEnvironment Set EnvInt=" & EnvInt00 & ", EnvChar='" & SqlText(EnvChar00) & "', EnvText='" & SqlText(EnvText00) & "', EnvSss1=" & EnvSss100 & ", EnvSss2=" & EnvSss200 & ", EnvSss3=" & EnvSss300 & ", EnvSss4=" & EnvSss400 & ", EnvSss5=" & EnvSss500 & " Where EnvID='" & SqlText(EnvID00) & "' And EnvKey='" & SqlText(EnvKey00) & "'"
 			Else
 				'   new add
@@ -267,14 +267,14 @@ Module basEnvironment
 			If EnvRs.RecordCount Then
 				EnvID00 = Trim(EnvID)
 				EnvKey00 = Trim(EnvKey)
-				EnvInt00 = GcGetValue((EnvRs.Fields("EnvInt").Value).ToString)
-				EnvChar00 = GsGetStringTrim((EnvRs.Fields("EnvChar").Value).ToString, 0)
+				EnvInt00 = GcGetValue(EnvRs.Fields("EnvInt").Value.ToString)
+				EnvChar00 = GsGetStringTrim(EnvRs.Fields("EnvChar").Value.ToString, 0)
 				EnvText00 = Trim(EnvString)
-				EnvSss100 = GcGetValue((EnvRs.Fields("EnvSss1").Value).ToString)
-				EnvSss200 = GcGetValue((EnvRs.Fields("EnvSss2").Value).ToString)
-				EnvSss300 = GcGetValue((EnvRs.Fields("EnvSss3").Value).ToString)
-				EnvSss400 = GcGetValue((EnvRs.Fields("EnvSss4").Value).ToString)
-				EnvSss500 = GcGetValue((EnvRs.Fields("EnvSss5").Value).ToString)
+				EnvSss100 = GcGetValue(EnvRs.Fields("EnvSss1").Value.ToString)
+				EnvSss200 = GcGetValue(EnvRs.Fields("EnvSss2").Value.ToString)
+				EnvSss300 = GcGetValue(EnvRs.Fields("EnvSss3").Value.ToString)
+				EnvSss400 = GcGetValue(EnvRs.Fields("EnvSss4").Value.ToString)
+				EnvSss500 = GcGetValue(EnvRs.Fields("EnvSss5").Value.ToString)
 				EnvSQL = "Update WelderixEnvironment Set EnvInt=" & EnvInt00 & ", EnvChar='" & SqlText(EnvChar00) & "', EnvText='" & SqlText(EnvText00) & "', EnvSss1=" & EnvSss100 & ", EnvSss2=" & EnvSss200 & ", EnvSss3=" & EnvSss300 & ", EnvSss4=" & EnvSss400 & ", EnvSss5=" & EnvSss500 & " Where EnvID='" & SqlText(EnvID00) & "' And EnvKey='" & SqlText(EnvKey00) & "'"
 			Else
 				'   new add

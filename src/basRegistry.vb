@@ -160,13 +160,13 @@ Module basRegistry
 				stKey = Trim(RegKey)
 				iiVal = RegValue
 				' Kept from the existing row so the UPDATE does not blank it.
-				isVal = GsGetStringTrim((ORc1.Fields.Item("RegChar").Value).ToString(), 0)
-				itVal = GsGetStringTrim((ORc1.Fields.Item("RegText").Value).ToString(), 0)
-				iiSss1 = CInt(GcGetValue((ORc1.Fields.Item("RegSss1").Value).ToString()))
-				iiSss2 = CInt(GcGetValue((ORc1.Fields.Item("RegSss2").Value).ToString()))
-				iiSss3 = CInt(GcGetValue((ORc1.Fields.Item("RegSss3").Value).ToString()))
-				iiSss4 = CInt(GcGetValue((ORc1.Fields.Item("RegSss4").Value).ToString()))
-				iiSss5 = CInt(GcGetValue((ORc1.Fields.Item("RegSss5").Value).ToString()))
+				isVal = GsGetStringTrim(ORc1.Fields.Item("RegChar").Value.ToString(), 0)
+				itVal = GsGetStringTrim(ORc1.Fields.Item("RegText").Value.ToString(), 0)
+				iiSss1 = CInt(GcGetValue(ORc1.Fields.Item("RegSss1").Value.ToString()))
+				iiSss2 = CInt(GcGetValue(ORc1.Fields.Item("RegSss2").Value.ToString()))
+				iiSss3 = CInt(GcGetValue(ORc1.Fields.Item("RegSss3").Value.ToString()))
+				iiSss4 = CInt(GcGetValue(ORc1.Fields.Item("RegSss4").Value.ToString()))
+				iiSss5 = CInt(GcGetValue(ORc1.Fields.Item("RegSss5").Value.ToString()))
 
 				If Sel = 0 Then
 					stQuery1 = "Update MdoRegistry Set RegInt=" & iiVal & ", RegChar='" & SqlText(isVal) & "', RegText='" & SqlText(itVal) & "', RegSss1=" & iiSss1 & ", RegSss2=" & iiSss2 & ", RegSss3=" & iiSss3 & ", RegSss4=" & iiSss4 & ", RegSss5=" & iiSss5 & " Where RegKey='" & SqlText(stKey) & "'"
@@ -248,16 +248,16 @@ Module basRegistry
 		If Err.Number = 0 Then
 			If ORc1.RecordCount <> 0 Then
 				stKey = Trim(RegKey)
-				iiVal = CLng(GcGetValue((ORc1.Fields.Item("RegInt").Value).ToString()))
+				iiVal = CLng(GcGetValue(ORc1.Fields.Item("RegInt").Value.ToString()))
 				' The same call is used on the insert path, so both paths store the same form of
 				' RegString.
 				isVal = GsGetStringTrim(RegString, 50)
-				itVal = GsGetStringTrim((ORc1.Fields.Item("RegText").Value).ToString(), 0)
-				iiSss1 = CInt(GcGetValue((ORc1.Fields.Item("RegSss1").Value).ToString()))
-				iiSss2 = CInt(GcGetValue((ORc1.Fields.Item("RegSss2").Value).ToString()))
-				iiSss3 = CInt(GcGetValue((ORc1.Fields.Item("RegSss3").Value).ToString()))
-				iiSss4 = CInt(GcGetValue((ORc1.Fields.Item("RegSss4").Value).ToString()))
-				iiSss5 = CInt(GcGetValue((ORc1.Fields.Item("RegSss5").Value).ToString()))
+				itVal = GsGetStringTrim(ORc1.Fields.Item("RegText").Value.ToString(), 0)
+				iiSss1 = CInt(GcGetValue(ORc1.Fields.Item("RegSss1").Value.ToString()))
+				iiSss2 = CInt(GcGetValue(ORc1.Fields.Item("RegSss2").Value.ToString()))
+				iiSss3 = CInt(GcGetValue(ORc1.Fields.Item("RegSss3").Value.ToString()))
+				iiSss4 = CInt(GcGetValue(ORc1.Fields.Item("RegSss4").Value.ToString()))
+				iiSss5 = CInt(GcGetValue(ORc1.Fields.Item("RegSss5").Value.ToString()))
 
 				If Sel = 0 Then
 					stQuery1 = "Update MdoRegistry Set RegInt=" & iiVal & ", RegChar='" & SqlText(isVal) & "', RegText='" & SqlText(itVal) & "', RegSss1=" & iiSss1 & ", RegSss2=" & iiSss2 & ", RegSss3=" & iiSss3 & ", RegSss4=" & iiSss4 & ", RegSss5=" & iiSss5 & " Where RegKey='" & SqlText(stKey) & "'"
@@ -334,14 +334,14 @@ Module basRegistry
 		If Err.Number = 0 Then
 			If ORc1.RecordCount <> 0 Then
 				stKey = Trim(RegKey)
-				iiVal = CLng(GcGetValue((ORc1.Fields.Item("RegInt").Value).ToString()))
-				isVal = GsGetStringTrim((ORc1.Fields.Item("RegChar").Value).ToString(), 0)
+				iiVal = CLng(GcGetValue(ORc1.Fields.Item("RegInt").Value.ToString()))
+				isVal = GsGetStringTrim(ORc1.Fields.Item("RegChar").Value.ToString(), 0)
 				itVal = Trim(RegString)
-				iiSss1 = CInt(GcGetValue((ORc1.Fields.Item("RegSss1").Value).ToString()))
-				iiSss2 = CInt(GcGetValue((ORc1.Fields.Item("RegSss2").Value).ToString()))
-				iiSss3 = CInt(GcGetValue((ORc1.Fields.Item("RegSss3").Value).ToString()))
-				iiSss4 = CInt(GcGetValue((ORc1.Fields.Item("RegSss4").Value).ToString()))
-				iiSss5 = CInt(GcGetValue((ORc1.Fields.Item("RegSss5").Value).ToString()))
+				iiSss1 = CInt(GcGetValue(ORc1.Fields.Item("RegSss1").Value.ToString()))
+				iiSss2 = CInt(GcGetValue(ORc1.Fields.Item("RegSss2").Value.ToString()))
+				iiSss3 = CInt(GcGetValue(ORc1.Fields.Item("RegSss3").Value.ToString()))
+				iiSss4 = CInt(GcGetValue(ORc1.Fields.Item("RegSss4").Value.ToString()))
+				iiSss5 = CInt(GcGetValue(ORc1.Fields.Item("RegSss5").Value.ToString()))
 
 				If Sel = 0 Then
 					stQuery1 = "Update MdoRegistry Set RegInt=" & iiVal & ", RegChar='" & SqlText(isVal) & "', RegText='" & SqlText(itVal) & "', RegSss1=" & iiSss1 & ", RegSss2=" & iiSss2 & ", RegSss3=" & iiSss3 & ", RegSss4=" & iiSss4 & ", RegSss5=" & iiSss5 & " Where RegKey='" & SqlText(stKey) & "'"

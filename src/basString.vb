@@ -61,7 +61,7 @@ Module basString
                 If iSel = 1 And A0 = "." Then Y = Y & A0
             Next
         End If
-        GsGetNumeric = CStr(Y)
+        GsGetNumeric = Y
     End Function
 
     Public Function GsGetString(ByVal Str As String, Optional ByVal Ln As Long = 0) As String

@@ -4,40 +4,40 @@ Module basValue
         ' Overflow or division by zero yields 0 instead of raising. Sx = 0 floors with Int, Sx = 2
         ' (the default) cuts to two decimals, and any other value leaves the result as is.
         On Error Resume Next
-        GcAdd = CDec(0)
+        GcAdd = 0
         Err.Clear()
         GcAdd = Val1 + Val2
-        If Err.Number Then GcAdd = CDec(0)
+        If Err.Number Then GcAdd = 0
         If Sx = 0 Then GcAdd = Int(GcAdd)
         If Sx = 2 Then GcAdd = GcCvtToCurrency(GcAdd)
     End Function
 
     Public Function GcSub(ByVal Val1 As Decimal, ByVal Val2 As Decimal, Optional ByVal Sx As Integer = 2) As Decimal
         On Error Resume Next
-        GcSub = CDec(0)
+        GcSub = 0
         Err.Clear()
         GcSub = Val1 - Val2
-        If Err.Number Then GcSub = CDec(0)
+        If Err.Number Then GcSub = 0
         If Sx = 0 Then GcSub = Int(GcSub)
         If Sx = 2 Then GcSub = GcCvtToCurrency(GcSub)
     End Function
 
     Public Function GcMul(ByVal Val1 As Decimal, ByVal Val2 As Decimal, Optional ByVal Sx As Integer = 2) As Decimal
         On Error Resume Next
-        GcMul = CDec(0)
+        GcMul = 0
         Err.Clear()
         GcMul = Val1 * Val2
-        If Err.Number Then GcMul = CDec(0)
+        If Err.Number Then GcMul = 0
         If Sx = 0 Then GcMul = Int(GcMul)
         If Sx = 2 Then GcMul = GcCvtToCurrency(GcMul)
     End Function
 
     Public Function GcDiv(ByVal Val1 As Decimal, ByVal Val2 As Decimal, Optional ByVal Sx As Integer = 2) As Decimal
         On Error Resume Next
-        GcDiv = CDec(0)
+        GcDiv = 0
         Err.Clear()
         GcDiv = Val1 / Val2
-        If Err.Number Then GcDiv = CDec(0)
+        If Err.Number Then GcDiv = 0
         If Sx = 0 Then GcDiv = Int(GcDiv)
         If Sx = 2 Then GcDiv = GcCvtToCurrency(GcDiv)
     End Function
@@ -124,7 +124,7 @@ Module basValue
             ' its first two digits give 12. Empty input gives 0.
             Y1 = GcAbs(Int(Val(Left(Str2, 2))))
         End If
-        GiStrToInteger2 = CInt(Y1)
+        GiStrToInteger2 = Y1
     End Function
 
     Public Function GiStrToInteger3(ByVal Str As String) As Integer
@@ -142,7 +142,7 @@ Module basValue
             Next
             Y1 = GcAbs(Int(Val(Left(Str2, 3))))
         End If
-        GiStrToInteger3 = CInt(Y1)
+        GiStrToInteger3 = Y1
     End Function
 
     Public Function GiStrToInteger4(ByVal Str As String) As Integer
@@ -160,7 +160,7 @@ Module basValue
             Next
             Y1 = GcAbs(Int(Val(Left(Str2, 4))))
         End If
-        GiStrToInteger4 = CInt(Y1)
+        GiStrToInteger4 = Y1
     End Function
 
     Public Function GoStrToInteger6(ByVal Str As String) As Long
@@ -178,7 +178,7 @@ Module basValue
             Next
             Y1 = GcAbs(Val(Left(Str2, 6)))
         End If
-        GoStrToInteger6 = CLng(Y1)
+        GoStrToInteger6 = Y1
     End Function
 
     Public Function GoStrToInteger7(ByVal Str As String) As Long
@@ -196,7 +196,7 @@ Module basValue
             Next
             Y1 = GcAbs(Val(Left(Str2, 7)))
         End If
-        GoStrToInteger7 = CLng(Y1)
+        GoStrToInteger7 = Y1
     End Function
 
     Public Function GcStrToIntCurrency(ByVal Str As String) As Decimal
@@ -205,7 +205,7 @@ Module basValue
         Dim Y1 As Decimal
         Dim Str1, Str2 As String
 
-        Y1 = CDec(0)
+        Y1 = 0
 
         Str1 = Str
         If Len(Str1) Then
@@ -219,7 +219,7 @@ Module basValue
             Next
             Y1 = CDec(Val(Left(Str2, 14)))
         End If
-        GcStrToIntCurrency = CDec(Y1)
+        GcStrToIntCurrency = Y1
     End Function
 
     Public Function GcStrToCurrency(ByVal Str As String) As Decimal
@@ -228,7 +228,7 @@ Module basValue
         Dim Y1 As Decimal
         Dim Str1, Str2 As String
 
-        Y1 = CDec(0)
+        Y1 = 0
 
         Str1 = Str
         If Len(Str1) Then
@@ -249,7 +249,7 @@ Module basValue
             ' Only the first 14 characters, sign and dot included, are read.
             Y1 = CDec(Val(Left(Str2, 14)))
         End If
-        GcStrToCurrency = CDec(Y1)
+        GcStrToCurrency = Y1
     End Function
 
     Public Function GcCvtToCurrency(ByVal Vlu As Decimal) As Decimal
@@ -259,7 +259,7 @@ Module basValue
         Dim Str1 As String
         Dim Str2 As String
 
-        Y1 = CDec(0)
+        Y1 = 0
 
         ' Str puts a space before a non-negative number, which Trim removes.
         Str1 = Trim(Str(Vlu))
@@ -279,7 +279,7 @@ Module basValue
             Next
             Y1 = CDec(Val(Left(Str2, 14)))
         End If
-        GcCvtToCurrency = CDec(Y1)
+        GcCvtToCurrency = Y1
     End Function
 
 End Module
