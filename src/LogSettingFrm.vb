@@ -55,7 +55,7 @@ Public Class LogSettingFrm
         ' Up on the first box leaves focus where it is.
         If e.KeyCode = Keys.Up Then Me.LogServerTxt.Focus()
         If e.KeyCode = Keys.Down Then Me.LogDbTxt.Focus()
-        If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Return Then
+        If e.KeyCode = Keys.Enter Then
             Me.LogDbTxt.Focus()
         End If
 
@@ -79,7 +79,7 @@ Public Class LogSettingFrm
         If e.KeyCode = Keys.Escape Then Me.LogExitCmd.Focus()
         If e.KeyCode = Keys.Up Then Me.LogServerTxt.Focus()
         If e.KeyCode = Keys.Down Then Me.LogIDTxt.Focus()
-        If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Return Then
+        If e.KeyCode = Keys.Enter Then
             Me.LogIDTxt.Focus()
         End If
     End Sub
@@ -99,7 +99,7 @@ Public Class LogSettingFrm
         If e.KeyCode = Keys.Escape Then Me.LogExitCmd.Focus()
         If e.KeyCode = Keys.Up Then Me.LogDbTxt.Focus()
         If e.KeyCode = Keys.Down Then Me.LogPassTxt.Focus()
-        If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Return Then
+        If e.KeyCode = Keys.Enter Then
             Me.LogPassTxt.Focus()
         End If
     End Sub
@@ -120,7 +120,7 @@ Public Class LogSettingFrm
         ' From the last box, Down and Enter move to the confirm button, not around to the first
         ' box.
         If e.KeyCode = Keys.Down Then Me.LogEnterCmd.Focus()
-        If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Return Then
+        If e.KeyCode = Keys.Enter Then
             Me.LogEnterCmd.Focus()
         End If
     End Sub
