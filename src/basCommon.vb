@@ -85,7 +85,6 @@ GtDbConnect_Error:
         ' WELDERIX Form Control... Trainning~~
         ' ( Open Key Event 가공된 Form 적용 )
         Dim AdoRstLogOn As New ADODB.Recordset
-        Dim GsTempPass2 As String
         Dim Str As String
         Dim GiTempReturnStatus As Integer
 
@@ -196,7 +195,6 @@ Err_MsgBox_Exit:
 
         Dim AdoRst As New ADODB.Recordset
         Dim StrSelect As String
-        Dim StrField1 As String, StrField2 As String, StrField3 As String, StrField4 As String
         Dim iTempAll As Integer, iTempView As Integer, iTempPrint As Integer, iTempKyolje As Integer
         Dim iTempFunction As Integer
 
@@ -253,7 +251,7 @@ Err_MsgBox_Exit:
         Dim i, j As Integer
         Dim GlTempLen As Long
         Dim GiTempAsc As Long
-        Dim TempStr, StrMid1, StrMid2 As String
+        Dim StrMid1, StrMid2 As String
         Dim GsTemp As String
         Dim GsInputStr As String
 

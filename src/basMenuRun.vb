@@ -22,7 +22,6 @@ Module basMenuRun
 	''' </summary>
 	Function GiWelderixChangeDate() As Integer
 		Dim Result As Integer
-		Result = 0
 		Result = GiWelderixChgDate
 		If Trim(GsUserID) = Trim(GsWelderixSpecialID) Then
 			Result = 0

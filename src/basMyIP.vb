@@ -3,7 +3,6 @@ Option Explicit On
 Module basMyIP
 	
 	Function GsGetComNoToIpNo(ByVal sComNo As String) As String
-		Dim Result As String
 		Dim sResult As String
 		Dim MyComNo As String
 		Dim DbComNo As String
@@ -23,14 +22,11 @@ Module basMyIP
 			End If
 		End If
 		
-		Result = MyComNo
-		
-		GsGetComNoToIpNo = Result
+		GsGetComNoToIpNo = MyComNo
 	End Function
 	
 	Function GsGetMyComputerIP(ByVal sComNo As String) As String
 		Dim Result As String
-		Dim MyComNo As String
 		
 		Dim I As Long
 		Dim AddVal As String
@@ -48,8 +44,7 @@ Module basMyIP
 		
 		Result = ""
 		
-		MyComNo = sComNo
-		strReturnUrl = "http://ip-lookup.example/lookup.php?Tna=" & MyComNo & ""
+		strReturnUrl = "http://ip-lookup.example/lookup.php?Tna=" & sComNo
 		
 		' Errors up to the reader setup are raised to the caller, since the error handler is set
 		' only after it.
@@ -82,10 +77,7 @@ Module basMyIP
 		HTMLstr = Replace(HTMLstr, vbLf, vbCrLf)
 		HTMLstr = Replace(HTMLstr, "<P>", vbCrLf)
 		
-		On Error GoTo ExitGetHostAddress
-		
-		If Trim("" & HTMLstr) <> "" Then
-		Else
+		If Trim(HTMLstr) = "" Then
 			GoTo ExitGetHostAddress
 		End If
 		
