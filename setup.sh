@@ -4,5 +4,5 @@
 set -e
 cd "$(dirname "$0")"
 apt-get update -qq
-DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-complete xvfb xauth fonts-nanum >/dev/null
+DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-complete xvfb fonts-nanum >/dev/null
 dotnet build TELDAFEN.slnx -nologo -v quiet -clp:ErrorsOnly
